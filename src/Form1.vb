@@ -15,7 +15,7 @@ Public Class Form1
     Dim thread As Thread
     Dim t As Integer
     Dim rid As String
-    Dim domain As String = "https://ordini.example"
+    Dim domain As String = My.Settings.Domain
     Dim o_type = {"RITIRO", "CONSEGNA", "TAVOLO"}
     Dim mRow As Integer = 0
     Dim newpage As Boolean = False
@@ -109,7 +109,7 @@ Public Class Form1
                             PrintDocument1.Print()
                         Next
                         ' order_id is posted back only after all copies are printed.
-                        Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" + rid + "&order_id=" + order("orders")(t)("order_id")))
+                        Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
 
                     Else
                         ' Rings on every poll for each status-0 order whose payment is not "In
@@ -122,7 +122,7 @@ Public Class Form1
                         ' payment types, and only while the menu item is checked.
                         If order("orders")(t)("order_status") = 0 And ConfermaAutomaticaToolStripMenuItem.Checked = True And (order("orders")(t)("payment_type") = "Alla consegna" Or order("orders")(t)("payment_type") = "Pagato" Or order("orders")(t)("payment_type") = "Importo errato" Or order("orders")(t)("payment_type") = "POS Mobile") Then
 
-                            Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/confirm_api", "&rid=" + rid + "&order_id=" + order("orders")(t)("order_id")))
+                            Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/confirm_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
                         End If
 
                     End If
@@ -153,7 +153,7 @@ Public Class Form1
                 ' polling loop.
                 PrintDocument1.PrinterSettings.Copies = Convert.ToInt32(TextBox1.Text)
                 PrintDocument1.Print()
-                Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/restaurant_api", "&rid=" + rid + "&order_id=" + order("orders")(t)("order_id")))
+                Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/restaurant_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
             Next
 
         End If
@@ -263,7 +263,7 @@ Public Class Form1
 
 
         If skip = 0 Then
-            yPos += Print_Line("ORDINE " + order("orders")(t)("order_count"), xPos, yPos, lenght, 30, 22, "Center", True, False, e)
+            yPos += Print_Line("ORDINE " & order("orders")(t)("order_count"), xPos, yPos, lenght, 30, 22, "Center", True, False, e)
             yPos += Print_Line(order("orders")(t)("order_date"), xPos, yPos, lenght, 10, 16, "Center", False, False, e)
 
             ' Only table orders (type 2) also print table_number.
@@ -280,7 +280,7 @@ Public Class Form1
             yPos += Print_Line(order("orders")(t)("client_name"), xPos, yPos, lenght, 8, 12, "Left", False, False, e)
             yPos += Print_Line(order("orders")(t)("client_address"), xPos, yPos, lenght, 8, 12, "Left", False, True, e)
 
-            yPos += Print_Line("Tel.: " + order("orders")(t)("client_phone"), xPos, yPos, lenght, 15, 12, "Left", False, False, e)
+            yPos += Print_Line("Tel.: " & order("orders")(t)("client_phone"), xPos, yPos, lenght, 15, 12, "Left", False, False, e)
 
             ' A non-empty message is boxed and wrapped. Otherwise a separator line is drawn.
             If order("orders")(t)("message") <> "" Then
@@ -310,10 +310,10 @@ Public Class Form1
 
             ' Dishes with id "000" print only the indented name, with no quantity.
             If order("orders")(t)("dishes")(d)("id").ToString = "000" Then
-                rowHeight = Print_Line("  " + order("orders")(t)("dishes")(d)("name"), xPos, yPos, column_width(0), 15, 10, "Left", False, True, e)
+                rowHeight = Print_Line("  " & order("orders")(t)("dishes")(d)("name"), xPos, yPos, column_width(0), 15, 10, "Left", False, True, e)
 
             Else
-                rowHeight = Print_Line(order("orders")(t)("dishes")(d)("quantity").ToString & "  " + order("orders")(t)("dishes")(d)("name"), xPos, yPos, column_width(0), 15, 10, "Left", False, True, e)
+                rowHeight = Print_Line(order("orders")(t)("dishes")(d)("quantity").ToString & "  " & order("orders")(t)("dishes")(d)("name"), xPos, yPos, column_width(0), 15, 10, "Left", False, True, e)
 
             End If
 
@@ -350,7 +350,7 @@ Public Class Form1
         e.Graphics.DrawLine(Pens.Black, xPos, yPos, xPos + lenght, yPos)
         yPos += 30
 
-        yPos += Print_Line("TOTALE: " + order("orders")(t)("total") + "€", xPos, yPos, lenght, 15, 16, "Center", True, False, e)
+        yPos += Print_Line("TOTALE: " & order("orders")(t)("total") + "€", xPos, yPos, lenght, 15, 16, "Center", True, False, e)
 
         yPos += Print_Line("", xPos, yPos, lenght, 60, 14, "Left", True, True, e)
 
