@@ -14,6 +14,8 @@ Public Class Form1
     Dim order
     Dim thread As Thread
     Dim t As Integer
+    ' Held by the polling thread and a double-click reprint while they use order, t and PrintDocument1.
+    Dim order_lock As New Object
     Dim rid As String
     Dim domain As String = My.Settings.Domain
     Dim o_type = {"RITIRO", "CONSEGNA", "TAVOLO"}
@@ -78,58 +80,65 @@ Public Class Form1
             Next
             Dim new_order_count As Integer = 0
             Dim skip_orders As Integer = 0
-            Try
-                order = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" & rid))
-            Catch e As Exception
-            End Try
+            Dim copies As Integer
+            SyncLock order_lock
+                Try
+                    order = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" & rid))
+                Catch e As Exception
+                    Continue While
+                End Try
 
 
-            If order("response") = "OK" Then
-                ' The loop counter is the class field t, not a local, because
-                ' PrintDocument1_PrintPage reads order("orders")(t) to know which order to draw.
-                ' Print() runs while t still points at the current order.
-                For t = 0 To order("orders").count - 1
-                    If order("orders")(t)("order_status") = 1 Or order("orders")(t)("order_status") = 8 Or order("orders")(t)("order_status") = 2 Then
-                        Dim row As DataRow = Me.ORDERSDataSet.ORDERS.NewRow()
-                        ' ID is the current row count plus one.
-                        row("ID") = Me.ORDERSDataSet.ORDERS.Count + 1
-                        row("ORDER_ID") = order("orders")(t)("order_count")
-                        row("CLIENT") = order("orders")(t)("client_name").ToString
-                        row("TOTAL") = order("orders")(t)("total")
-                        row("DATE_TIME") = order("orders")(t)("order_date").ToString
-                        ' order_type indexes o_type: 0 RITIRO, 1 CONSEGNA, 2 TAVOLO. Any other
-                        ' value throws here.
-                        row("TYPE") = o_type(order("orders")(t)("order_type"))
-                        Me.ORDERSDataSet.ORDERS.Rows.Add(row)
+                If order("response") = "OK" Then
+                    ' The loop counter is the class field t, not a local, because
+                    ' PrintDocument1_PrintPage reads order("orders")(t) to know which order to draw.
+                    ' Print() runs while t still points at the current order.
+                    For t = 0 To order("orders").count - 1
+                        If order("orders")(t)("order_status") = 1 Or order("orders")(t)("order_status") = 8 Or order("orders")(t)("order_status") = 2 Then
+                            ' With no number in the copies box the order waits for a later poll.
+                            If Not Integer.TryParse(TextBox1.Text, copies) Then Continue For
+                            Dim row As DataRow = Me.ORDERSDataSet.ORDERS.NewRow()
+                            ' ID is the current row count plus one.
+                            row("ID") = Me.ORDERSDataSet.ORDERS.Count + 1
+                            row("ORDER_ID") = order("orders")(t)("order_count")
+                            row("CLIENT") = order("orders")(t)("client_name").ToString
+                            row("TOTAL") = order("orders")(t)("total")
+                            row("DATE_TIME") = order("orders")(t)("order_date").ToString
+                            ' order_type indexes o_type: 0 RITIRO, 1 CONSEGNA, 2 TAVOLO. Any other
+                            ' value throws here.
+                            row("TYPE") = o_type(order("orders")(t)("order_type"))
+                            ' The grid is bound to ORDERS: the row is added on the form's thread.
+                            Me.BeginInvoke(Sub() Me.ORDERSDataSet.ORDERS.Rows.Add(row))
 
-                        ' TextBox1 holds the number of copies, and each copy is a separate Print()
-                        ' call. A value of 0 prints nothing.
-                        For i As Integer = 1 To Convert.ToInt32(TextBox1.Text)
-                            PrintDocument1.PrinterSettings.PrinterName = ComboBox1.Items(ComboBox1.SelectedIndex).ToString
-                            PrintDocument1.Print()
-                        Next
-                        ' order_id is posted back only after all copies are printed.
-                        Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
+                            ' TextBox1 holds the number of copies, and each copy is a separate Print()
+                            ' call. A value of 0 prints nothing.
+                            For i As Integer = 1 To copies
+                                PrintDocument1.PrinterSettings.PrinterName = ComboBox1.Items(ComboBox1.SelectedIndex).ToString
+                                PrintDocument1.Print()
+                            Next
+                            ' order_id is posted back only after all copies are printed.
+                            Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
 
-                    Else
-                        ' Rings on every poll for each status-0 order whose payment is not "In
-                        ' attesa".
-                        If order("orders")(t)("order_status") = 0 And order("orders")(t)("payment_type") <> "In attesa" Then
-                            My.Computer.Audio.Play("notify.wav", AudioPlayMode.Background)
+                        Else
+                            ' Rings on every poll for each status-0 order whose payment is not "In
+                            ' attesa".
+                            If order("orders")(t)("order_status") = 0 And order("orders")(t)("payment_type") <> "In attesa" Then
+                                My.Computer.Audio.Play("notify.wav", AudioPlayMode.Background)
+                            End If
+
+                            ' Auto-confirm applies only to status-0 orders with one of these four
+                            ' payment types, and only while the menu item is checked.
+                            If order("orders")(t)("order_status") = 0 And ConfermaAutomaticaToolStripMenuItem.Checked = True And (order("orders")(t)("payment_type") = "Alla consegna" Or order("orders")(t)("payment_type") = "Pagato" Or order("orders")(t)("payment_type") = "Importo errato" Or order("orders")(t)("payment_type") = "POS Mobile") Then
+
+                                Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/confirm_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
+                            End If
+
                         End If
 
-                        ' Auto-confirm applies only to status-0 orders with one of these four
-                        ' payment types, and only while the menu item is checked.
-                        If order("orders")(t)("order_status") = 0 And ConfermaAutomaticaToolStripMenuItem.Checked = True And (order("orders")(t)("payment_type") = "Alla consegna" Or order("orders")(t)("payment_type") = "Pagato" Or order("orders")(t)("payment_type") = "Importo errato" Or order("orders")(t)("payment_type") = "POS Mobile") Then
+                    Next
 
-                            Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/confirm_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
-                        End If
-
-                    End If
-
-                Next
-
-            End If
+                End If
+            End SyncLock
 
             ProgressBar1.Value = 0
 
@@ -140,23 +149,28 @@ Public Class Form1
 
         Dim new_order_count As Integer = 0
         Dim skip_orders As Integer = 0
-        Try
-            order = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" & rid & "&id=" & id))
-        Catch e As Exception
-        End Try
+        Dim copies As Integer
+        SyncLock order_lock
+            Try
+                order = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" & rid & "&id=" & id))
+            Catch e As Exception
+                Exit Function
+            End Try
 
-        If order("response") = "OK" Then
-            For t = 0 To order("orders").count - 1
+            If order("response") = "OK" AndAlso Integer.TryParse(TextBox1.Text, copies) Then
+                For t = 0 To order("orders").count - 1
 
-                PrintDocument1.PrinterSettings.PrinterName = ComboBox1.Items(ComboBox1.SelectedIndex).ToString
-                ' Copies are set on the printer settings and Print() is called once, unlike the
-                ' polling loop.
-                PrintDocument1.PrinterSettings.Copies = Convert.ToInt32(TextBox1.Text)
-                PrintDocument1.Print()
-                Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/restaurant_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
-            Next
+                    PrintDocument1.PrinterSettings.PrinterName = ComboBox1.Items(ComboBox1.SelectedIndex).ToString
+                    ' Copies are set on the printer settings and Print() is called once, unlike the
+                    ' polling loop, which prints each copy itself: they go back to 1 after.
+                    PrintDocument1.PrinterSettings.Copies = copies
+                    PrintDocument1.Print()
+                    PrintDocument1.PrinterSettings.Copies = 1
+                    Dim order_conf As JObject = JObject.Parse(Send_to_Server(domain & "/restaurant_api", "&rid=" + rid + "&order_id=" & order("orders")(t)("order_id")))
+                Next
 
-        End If
+            End If
+        End SyncLock
 
 
     End Function
@@ -180,9 +194,9 @@ Public Class Form1
 
             stream.Write(data, 0, data.Length)
         End Using
-        Dim o_resp As WebResponse = o_request.GetResponse()
-        Dim o_read As New StreamReader(o_resp.GetResponseStream())
-        Return o_read.ReadToEnd()
+        Using o_resp As WebResponse = o_request.GetResponse(), o_read As New StreamReader(o_resp.GetResponseStream())
+            Return o_read.ReadToEnd()
+        End Using
 
     End Function
 
@@ -230,6 +244,7 @@ Public Class Form1
         End If
 
         e.Graphics.DrawString(text, font, Brushes.Black, rectWork, right)
+        font.Dispose()
 
         Return (size2.Height * lines) + Margin
     End Function
@@ -355,6 +370,7 @@ Public Class Form1
         yPos += Print_Line("", xPos, yPos, lenght, 60, 14, "Left", True, True, e)
 
         mRow = 0
+        skip = 0
         dgv = Nothing
 
 
@@ -502,17 +518,17 @@ Public Class Form1
 
     Private Sub DataGridView3_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView3.CellContentDoubleClick
         Dim message As String = "Stampare l'ordine?"
-        Dim style As Integer = vbOK + vbYes
+        Dim style As Integer = vbYesNo
         Dim title As String = ""
 
         Dim Response As Object
 
-        Response = MsgBox(message)
+        Response = MsgBox(message, style)
         Dim id As Integer
         ' Cell 0 is the N. ORDINE column, bound to ORDER_ID.
         id = CInt(DataGridView3.Rows(e.RowIndex).Cells(0).Value.ToString)
 
-        get_single_order(id)
+        If Response = vbYes Then get_single_order(id)
     End Sub
 
     Private Sub ConfermaAutomaticaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfermaAutomaticaToolStripMenuItem.Click

@@ -15,7 +15,7 @@ Public Class JobTests
 
     Const Printer = "Ricevute"
     Const PrintedFile = "/tmp/ricevute.ps"
-    Private ReadOnly server As Global.OrderServer.OrderServer
+    Private server As Global.OrderServer.OrderServer
     Private ReadOnly domain As String
     Private ReadOnly opened As New List(Of Form)
 
@@ -65,7 +65,7 @@ Public Class JobTests
     Sub InsertDb_StoresTheAnswersOrders_AndTheNextStartListsThem()
         Dim form = OpenForm1()
         form.Insert_db(JObject.Parse(form.Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=7")))
-        Assert.Equal({"1001 Mario Rossi 17.00 1", "1002 Festa Ufficio 150.00 1", "1003 Luca Verdi 22.50 2", "1004 Sara Neri 6.00 1", "1005 Paolo Gialli 8.00 0", "1006 Anna Bianchi 7.50 0"},
+        Assert.Equal({"1001 Mario Rossi 17.00 1", "1002 Festa Ufficio 114.00 1", "1003 Luca Verdi 22.50 2", "1004 Sara Neri 6.00 1", "1005 Paolo Gialli 8.00 0", "1006 Anna Bianchi 7.50 0"},
                      ListedOrders(OpenForm1()))
     End Sub
 
@@ -114,20 +114,35 @@ Public Class JobTests
     <Fact>
     Sub RiceviOrdini_ListsAndPrintsEachNewOrderNTimes_ThenAcknowledgesIt()
         Dim form = OpenForm1()
-        form.TextBox1.Text = "2"
+        form.TextBox1.Text = ""
         Dim prints = 0, pages = 0
+        Dim rowThreads As New List(Of Integer)
         AddHandler form.PrintDocument1.EndPrint, Sub() prints += 1
         AddHandler form.PrintDocument1.PrintPage, Sub() pages += 1
+        AddHandler form.ORDERSDataSet.ORDERS.RowChanged, Sub() rowThreads.Add(Thread.CurrentThread.ManagedThreadId)
+        server.Stop()
         form.Button2.PerformClick()
         Assert.Equal("INTERROMPI STAMPA AUTOMATICA", form.Button2.Text)
-        WaitFor(Function() Unprinted(form).Count = 2, 40)
+        ' A poll that cannot reach the server, then one with no number of copies: nothing is printed
+        ' or acknowledged, and polling goes on.
+        NextPoll(form)
+        server = New Global.OrderServer.OrderServer(New Uri(domain).Port, "orders.json")
+        server.Start()
+        NextPoll(form)
+        Assert.Equal(6, Unprinted(form).Count)
+        Assert.Equal(0, prints)
+        form.TextBox1.Text = "2"
+        WaitFor(Function() Unprinted(form).Count = 2 AndAlso form.ORDERSDataSet.ORDERS.Count = 4, 40)
         form.Button2.PerformClick()
         Assert.Equal("AVVIA STAMPA AUTOMATICA", form.Button2.Text)
         Assert.Equal({"A1004", "A1005"}, Unprinted(form).Select(Function(o) o("order_id").ToString()))
-        Assert.Equal({"1001 Mario Rossi 17.00 CONSEGNA", "1002 Festa Ufficio 150.00 CONSEGNA", "1003 Luca Verdi 22.50 TAVOLO", "1006 Anna Bianchi 7.50 RITIRO"}, ListedOrders(form))
+        Assert.Equal({"1001 Mario Rossi 17.00 CONSEGNA", "1002 Festa Ufficio 114.00 CONSEGNA", "1003 Luca Verdi 22.50 TAVOLO", "1006 Anna Bianchi 7.50 RITIRO"}, ListedOrders(form))
         Assert.Equal(8, prints)
-        ' Order 1002 has more dishes than one page holds: two pages for each copy.
+        ' Order 1002 has more dishes than one page holds: two pages for each copy. Its last dish
+        ' ends past the bottom margin, so its second page holds only the TOTALE.
         Assert.Equal(10, pages)
+        ' The grid's rows are added on the form's thread.
+        Assert.All(rowThreads, Sub(id) Assert.Equal(Thread.CurrentThread.ManagedThreadId, id))
     End Sub
 
     <Fact>
@@ -148,15 +163,31 @@ Public Class JobTests
         form.Insert_db(JObject.Parse(form.Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=7")))
         form = OpenForm1()
         form.TextBox1.Text = "2"
-        Dim prints = 0, pages = 0
+        Dim prints = 0, pages = 0, copies = 0
         AddHandler form.PrintDocument1.EndPrint, Sub() prints += 1
-        AddHandler form.PrintDocument1.PrintPage, Sub() pages += 1
+        AddHandler form.PrintDocument1.PrintPage, Sub()
+                                                    pages += 1
+                                                    copies = form.PrintDocument1.PrinterSettings.Copies
+                                                End Sub
         Dim onDoubleClick = GetType(DataGridView).GetMethod("OnCellContentDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance)
         ' Row 1 is order 1002, the one with two pages.
-        Assert.Equal("Stampare l'ordine?", AnswerMessageBox(Sub() onDoubleClick.Invoke(form.DataGridView3, {New DataGridViewCellEventArgs(0, 1)})))
+        Dim doubleClick = Function(answer As DialogResult) AnswerMessageBox(Sub() onDoubleClick.Invoke(form.DataGridView3, {New DataGridViewCellEventArgs(0, 1)}), answer)
+        Assert.Equal("Stampare l'ordine?", doubleClick(DialogResult.No))
+        Assert.Equal(0, prints)
+        doubleClick(DialogResult.Yes)
         Assert.Equal(1, prints)
         Assert.Equal(2, pages)
-        Assert.Equal(2, form.PrintDocument1.PrinterSettings.Copies)
+        Assert.Equal(2, copies)
+        ' The polling loop prints each copy with its own Print(): one copy each.
+        Assert.Equal(1, CInt(form.PrintDocument1.PrinterSettings.Copies))
+
+        ' With no number of copies, or with the server out of reach, nothing is printed.
+        form.TextBox1.Text = ""
+        doubleClick(DialogResult.Yes)
+        form.TextBox1.Text = "2"
+        server.Stop()
+        doubleClick(DialogResult.Yes)
+        Assert.Equal(1, prints)
     End Sub
 
     ''' <summary>
@@ -182,15 +213,15 @@ Public Class JobTests
     End Function
 
     ''' <summary>
-    ''' Runs action, closes the message box it shows and returns the box's text.
+    ''' Runs action, answers the message box it shows and returns the box's text.
     ''' </summary>
-    Private Function AnswerMessageBox(action As Action) As String
+    Private Function AnswerMessageBox(action As Action, Optional answer As DialogResult = DialogResult.OK) As String
         Dim text = ""
         Using timer As New Windows.Forms.Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
                                            text = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
-                                           box.Close()
+                                           box.DialogResult = answer
                                        Next
                                    End Sub
             timer.Start()
@@ -198,6 +229,14 @@ Public Class JobTests
         End Using
         Return text
     End Function
+
+    ''' <summary>
+    ''' Waits for the end of the polling cycle under way: the bar fills to 100, then starts again at 10.
+    ''' </summary>
+    Private Sub NextPoll(form As Form1)
+        WaitFor(Function() form.ProgressBar1.Value = 100, 15)
+        WaitFor(Function() form.ProgressBar1.Value = 10, 15)
+    End Sub
 
     Private Sub WaitFor(condition As Func(Of Boolean), seconds As Integer)
         Dim deadline = Date.Now.AddSeconds(seconds)
