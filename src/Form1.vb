@@ -37,7 +37,7 @@ Public Class Form1
             conn.Open()
             Using cmd As New OleDbCommand(sql, conn)
                 cmd.Parameters.Add("@a", OleDbType.VarWChar).Value = str
-                Dim result As Integer = cmd.ExecuteNonQuery()
+                cmd.ExecuteNonQuery()
             End Using
             conn.Close()
         End Using
@@ -58,7 +58,7 @@ Public Class Form1
                     cmd.Parameters.Add("@c", OleDbType.VarWChar).Value = orders(i)("total").ToString()
                     cmd.Parameters.Add("@d", OleDbType.VarWChar).Value = orders(i)("order_date").ToString()
                     cmd.Parameters.Add("@e", OleDbType.VarWChar).Value = orders(i)("order_type").ToString()
-                    Dim result As Integer = cmd.ExecuteNonQuery()
+                    cmd.ExecuteNonQuery()
                 End Using
             Next
 
@@ -78,8 +78,6 @@ Public Class Form1
                 threading.Thread.Sleep(1000)
 
             Next
-            Dim new_order_count As Integer = 0
-            Dim skip_orders As Integer = 0
             Dim copies As Integer
             SyncLock order_lock
                 Try
@@ -147,8 +145,6 @@ Public Class Form1
     End Function
     Function get_single_order(id As Integer) As Task
 
-        Dim new_order_count As Integer = 0
-        Dim skip_orders As Integer = 0
         Dim copies As Integer
         SyncLock order_lock
             Try
@@ -254,15 +250,8 @@ Public Class Form1
     ''' It stays 0 for a new order, so the header is drawn only on the first page.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim dgv As DataGridView = DataGridView3
-
-        Dim right As New StringFormat(StringFormatFlags.LineLimit)
-        right.Alignment = StringAlignment.Center
-        right.Trimming = StringTrimming.EllipsisCharacter
-
         Dim yPos As Single = 100
         Dim leftMargin As Single = 0.0F
-        Dim topMargin As Single = 0.0F
         Dim xPos As Single = 0.0F
 
         Dim Width As Single = e.PageBounds.Width
@@ -310,15 +299,9 @@ Public Class Form1
 
         If skip = 0 Then
             yPos += 30
-        Else
-            yPos += 0
         End If
         Dim x3 = Math.Max(0, skip)
-        Dim x2 = Math.Max(0, skip2)
-        Dim x = Math.Max(0, skip3)
-        Dim x4 = x3
 
-        ' x4 follows d, so skip can be set from it when a page break occurs.
         For d = x3 To order("orders")(t)("dishes").count - 1
             xPos = leftMargin
             Dim rowHeight As Single = 0.0F
@@ -344,7 +327,7 @@ Public Class Form1
             If yPos + rowHeight > e.MarginBounds.Bottom Then
                 e.HasMorePages = True
                 mRow -= 1
-                skip = x4 + 1
+                skip = d + 1
 
                 newpage = True
 
@@ -358,7 +341,6 @@ Public Class Form1
             End If
 
             yPos += rowHeight
-            x4 += 1
         Next
         xPos = leftMargin
 
@@ -371,7 +353,6 @@ Public Class Form1
 
         mRow = 0
         skip = 0
-        dgv = Nothing
 
 
 
@@ -397,8 +378,7 @@ Public Class Form1
         Me.ORDERSDataSet.ORDERS.Columns(0).AutoIncrement = True
         CheckForIllegalCrossThreadCalls = False
         For Each printer As String In Drawing.Printing.PrinterSettings.InstalledPrinters
-            Dim printer_row As String() = New String() {printer}
-            ComboBox1.Items.Add(printer_row(0))
+            ComboBox1.Items.Add(printer)
         Next
         ' Row 0, column 1 of PRINTERS holds the saved printer name. FindStringExact returns -1
         ' when that printer is not installed, leaving no selection.
@@ -428,7 +408,7 @@ Public Class Form1
             thread.Abort()
 
         Else
-            If ComboBox1.Text.ToString = "" Then
+            If ComboBox1.Text = "" Then
                 MsgBox("Selezionare prima una stampante dal menù a tendina....")
             Else
                 Button2.Text = "INTERROMPI STAMPA AUTOMATICA"
@@ -485,14 +465,11 @@ Public Class Form1
     ''' </summary>
     Private Sub PrintDocument2_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument2.PrintPage
         Dim yPos As Single = e.MarginBounds.Top
-        Dim topMargin As Single = 0.0F
         Dim xPos As Single = e.MarginBounds.Left
         Dim xPos2 As Single = 0.0F
 
         Dim Width As Single = e.PageBounds.Width
         Dim lenght As Single = Width - xPos
-
-        Dim first As Boolean = True
 
         ' This Margin pushes the next line to the page bottom minus the top margin.
         yPos += Print_Line("Larghezza: " + e.PageBounds.Width.ToString + " - " + "Altezza: " + e.PageBounds.Bottom.ToString + " - " + "Margine dx: " + e.MarginBounds.Right.ToString, xPos2, yPos, lenght, e.MarginBounds.Bottom - yPos - e.MarginBounds.Top, 22, "Center", True, True, e)
@@ -519,7 +496,6 @@ Public Class Form1
     Private Sub DataGridView3_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView3.CellContentDoubleClick
         Dim message As String = "Stampare l'ordine?"
         Dim style As Integer = vbYesNo
-        Dim title As String = ""
 
         Dim Response As Object
 
