@@ -9,7 +9,7 @@ Imports Newtonsoft.Json.Linq
 Imports System.Drawing.Printing
 Imports System.Runtime.InteropServices
 Public Class Form1
-    Dim default_state = False
+    Dim polling = False
     Dim msg As String = ""
     Dim order
     Dim thread As Thread
@@ -28,7 +28,7 @@ Public Class Form1
     Dim np = False
 
 
-    Function Update_db(str As String)
+    Function Update_db(printer_name As String)
         ' OleDb binds parameters by position, not by name. The Add calls must follow the order of
         ' the placeholders.
         Dim sql As String = "UPDATE PRINTERS SET PRINTER = @a WHERE ID = 1"
@@ -36,7 +36,7 @@ Public Class Form1
 
             conn.Open()
             Using cmd As New OleDbCommand(sql, conn)
-                cmd.Parameters.Add("@a", OleDbType.VarWChar).Value = str
+                cmd.Parameters.Add("@a", OleDbType.VarWChar).Value = printer_name
                 cmd.ExecuteNonQuery()
             End Using
             conn.Close()
@@ -201,30 +201,30 @@ Public Class Form1
     ''' result to yPos to move down the page.
     ''' </summary>
     Function Print_Line(text As String, x As Integer, y As Integer, width As Integer, Margin As Integer, size As Integer, align As String, box As Boolean, mline As Boolean, e As PrintPageEventArgs)
-        Dim right As StringFormat
+        Dim string_format As StringFormat
         ' "Right" is produced with right-to-left direction and Near alignment, not with
         ' StringAlignment.Far.
         If align = "Right" Then
-            right = New StringFormat(StringFormatFlags.DirectionRightToLeft)
+            string_format = New StringFormat(StringFormatFlags.DirectionRightToLeft)
         Else
-            right = New StringFormat(StringFormatFlags.LineLimit)
+            string_format = New StringFormat(StringFormatFlags.LineLimit)
         End If
 
         If align = "Center" Then
-            right.Alignment = StringAlignment.Center
+            string_format.Alignment = StringAlignment.Center
         Else
-            right.Alignment = StringAlignment.Near
+            string_format.Alignment = StringAlignment.Near
         End If
-        right.Trimming = StringTrimming.EllipsisCharacter
+        string_format.Trimming = StringTrimming.EllipsisCharacter
 
         Dim font As Font = New Drawing.Font(FontFamily.GenericSansSerif, size, FontStyle.Bold)
-        Dim size2 As SizeF = e.Graphics.MeasureString(text, font)
+        Dim text_size As SizeF = e.Graphics.MeasureString(text, font)
         Dim lines As Double = 1
         If mline = True Then
             ' Multi-line height is the measured width divided by the column width, rounded up. For
             ' example, 450 / 200 = 2.25 gives 3 lines. An exact 2.0 stays 2, and anything under 1
             ' becomes 1.
-            lines = size2.Width / width
+            lines = text_size.Width / width
 
             If lines > 1 Then
                 lines = Int(lines) + 1
@@ -233,16 +233,16 @@ Public Class Form1
         End If
         lines = Math.Max(lines, 1)
 
-        Dim rectWork As New RectangleF(x, y, width, size2.Height * lines)
+        Dim rectWork As New RectangleF(x, y, width, text_size.Height * lines)
 
         If box = True Then
             e.Graphics.DrawRectangle(Pens.Black, rectWork.Left, rectWork.Top, rectWork.Width, rectWork.Height)
         End If
 
-        e.Graphics.DrawString(text, font, Brushes.Black, rectWork, right)
+        e.Graphics.DrawString(text, font, Brushes.Black, rectWork, string_format)
         font.Dispose()
 
-        Return (size2.Height * lines) + Margin
+        Return (text_size.Height * lines) + Margin
     End Function
 
     ''' <summary>
@@ -300,9 +300,9 @@ Public Class Form1
         If skip = 0 Then
             yPos += 30
         End If
-        Dim x3 = Math.Max(0, skip)
+        Dim first_dish = Math.Max(0, skip)
 
-        For d = x3 To order("orders")(t)("dishes").count - 1
+        For d = first_dish To order("orders")(t)("dishes").count - 1
             xPos = leftMargin
             Dim rowHeight As Single = 0.0F
 
@@ -400,11 +400,10 @@ Public Class Form1
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
-        ' default_state is True while the polling thread is running.
-        If default_state = True Then
+        If polling = True Then
             Button2.Text = "AVVIA STAMPA AUTOMATICA"
             Button2.BackColor = Color.LightGreen
-            default_state = False
+            polling = False
             thread.Abort()
 
         Else
@@ -416,7 +415,7 @@ Public Class Form1
                 ' Polling runs off the UI thread so its one-second sleeps do not freeze the form.
                 thread = New Thread(Sub() getorders())
                 thread.Start()
-                default_state = True
+                polling = True
             End If
 
         End If
@@ -434,7 +433,7 @@ Public Class Form1
     End Sub
 
     Private Sub form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        If default_state = True Then
+        If polling = True Then
             thread.Abort()
         End If
         Form2.Close()
