@@ -28,7 +28,7 @@ Public Class Form1
     Dim np = False
 
 
-    Function Update_db(printer_name As String)
+    Sub Update_db(printer_name As String)
         ' OleDb binds parameters by position, not by name. The Add calls must follow the order of
         ' the placeholders.
         Dim sql As String = "UPDATE PRINTERS SET PRINTER = @a WHERE ID = 1"
@@ -41,8 +41,8 @@ Public Class Form1
             End Using
             conn.Close()
         End Using
-    End Function
-    Function Insert_db(ord)
+    End Sub
+    Sub Insert_db(ord)
         Dim orders = ord("orders")
         Dim data_count As Integer = orders.Count()
         ' Parameters are added in the same order as @a..@e because OleDb binds them by position.
@@ -65,13 +65,13 @@ Public Class Form1
 
             conn.Close()
         End Using
-    End Function
+    End Sub
     ''' <summary>
     ''' Runs on the worker thread. Each cycle waits about 10 s (10 × 1000 ms, with the bar filling
     ''' 10..100), then polls. Statuses 1, 8 and 2 are added to the grid, printed and acknowledged.
     ''' Status 0 may ring or be auto-confirmed.
     ''' </summary>
-    Function getorders() As Task
+    Sub getorders()
         While (1)
             For i As Integer = 1 To 10
                 ProgressBar1.Value = 10 * i
@@ -142,15 +142,15 @@ Public Class Form1
 
         End While
 
-    End Function
-    Function get_single_order(id As Integer) As Task
+    End Sub
+    Sub get_single_order(id As Integer)
 
         Dim copies As Integer
         SyncLock order_lock
             Try
                 order = JObject.Parse(Send_to_Server(domain & "/api/restaurant_api_v2", "&rid=" & rid & "&id=" & id))
             Catch e As Exception
-                Exit Function
+                Exit Sub
             End Try
 
             If order("response") = "OK" AndAlso Integer.TryParse(TextBox1.Text, copies) Then
@@ -169,7 +169,7 @@ Public Class Form1
         End SyncLock
 
 
-    End Function
+    End Sub
     ''' <summary>
     ''' Posts param as a UTF-8 form body and returns the response body as text. Callers build param
     ''' starting with "&amp;".
